@@ -175,9 +175,11 @@ Public Class Form1
                             Dim currentTimestamp As String
 
                             ' Integer timestamps are turned into text so every gap stores one
-                            ' string type. Any other reported type aborts the whole analysis
-                            ' through the general handler.
-                            If reader.GetFieldType(1) Is GetType(String) Then
+                            ' string type, and a NULL becomes empty text. Any other reported type
+                            ' aborts the whole analysis through the general handler.
+                            If reader.IsDBNull(1) Then
+                                currentTimestamp = String.Empty
+                            ElseIf reader.GetFieldType(1) Is GetType(String) Then
                                 currentTimestamp = reader.GetString(1)
                             ElseIf reader.GetFieldType(1) Is GetType(Long) OrElse reader.GetFieldType(1) Is GetType(Integer) Then
                                 currentTimestamp = reader.GetInt64(1).ToString()
@@ -195,8 +197,9 @@ Public Class Form1
                                 End If
                             End If
 
-                            ' Check if the timestamp is invalid (null, zero, etc.)
-                            If IsDBNull(reader(1)) OrElse Convert.ToDouble(reader(1)) <= 0 Then
+                            ' Check if the timestamp is invalid (null, zero, etc.); date text is
+                            ' not a number and is not checked.
+                            If IsDBNull(reader(1)) OrElse (IsNumeric(reader(1)) AndAlso Convert.ToDouble(reader(1)) <= 0) Then
                                 foundInvalidTimestamp = True ' Set the flag if any invalid timestamp is found
                             End If
 
@@ -303,11 +306,14 @@ Public Class Form1
         ' Seconds elapsed since the Unix epoch at this moment, used as the yardstick for the
         ' averages below.
         Dim currentTime As Double = (DateTime.UtcNow - New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalSeconds
-        ' Example with a yardstick of 1,000: 20,000 gives milliseconds, 5,000 gives seconds, and
-        ' 500 gives Mac Absolute Time. Exactly 1,000, or zero or less, gives "None".
+        ' The same moment counted from the Mac epoch. An average beyond it would be a Mac Absolute
+        ' Time in the future, so it is taken as Unix seconds.
+        Dim currentMacTime As Double = (DateTime.UtcNow - New DateTime(2001, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalSeconds
+        ' Example with yardsticks of 1,000 (Unix) and 700 (Mac): 20,000 gives milliseconds, 800
+        ' gives seconds, and 500 or exactly 700 gives Mac Absolute Time. Zero or less gives "None".
         If avgTimestamp > currentTime * 10 Then
             Return "Unix - milliseconds"
-        ElseIf avgTimestamp > currentTime Then
+        ElseIf avgTimestamp > currentMacTime Then
             Return "Unix - seconds"
         ElseIf avgTimestamp > 0 AndAlso avgTimestamp < currentTime Then
             Return "Mac Absolute Time"

@@ -30,9 +30,10 @@ Public Class Form2
 
     ''' <summary>
     ''' Unknown formats return the raw text unchanged. Every conversion is treated as UTC, and a
-    ''' blank or non-numeric timestamp makes Double.Parse throw.
+    ''' blank or non-numeric timestamp, such as date text, is returned unchanged too.
     ''' </summary>
     Private Function ConvertTimestamp(rawTimestamp As String, format As String) As String
+        If Not IsNumeric(rawTimestamp) Then Return rawTimestamp
         ' Drop the " (suggested)" label so a suggested choice matches the same case as its plain
         ' name.
         format = format.Replace(" (suggested)", "")
@@ -76,7 +77,12 @@ Public Class Form2
                     For Each cell As DataGridViewCell In row.Cells
                         ' Empty cells are written as empty fields, so each line keeps the same
                         ' number of commas.
-                        rowData.Add(If(cell.Value IsNot Nothing, cell.Value.ToString(), ""))
+                        Dim field As String = If(cell.Value IsNot Nothing, cell.Value.ToString(), "")
+                        ' A field holding a comma, quote or line break is quoted, its quotes doubled.
+                        If field.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+                            field = """" & field.Replace("""", """""") & """"
+                        End If
+                        rowData.Add(field)
                     Next
                     sw.WriteLine(String.Join(",", rowData))
                 Next

@@ -50,13 +50,18 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SelectDateColumnSuggestsAFormatFromTheAverageOrSaysWhyNot()
-        Using app As New Ui("CREATE TABLE events(id INTEGER PRIMARY KEY, ms INTEGER, due TEXT, behind INTEGER, blob_date BLOB, empty_date REAL); " &
-                            "INSERT INTO events VALUES (1, 1700000000000, '2100-01-01 00:00:00', -5, x'00', NULL)")
+        Using app As New Ui("CREATE TABLE events(id INTEGER PRIMARY KEY, ms INTEGER, due TEXT, behind INTEGER, blob_date BLOB, empty_date REAL, secs INTEGER, mac INTEGER); " &
+                            "INSERT INTO events VALUES (1, 1700000000000, '2100-01-01 00:00:00', -5, x'00', NULL, 1700000000, 721692800)")
             app.Choose(0, 0, 1)
             Assert.Equal("None|Unix - seconds|Unix - milliseconds (suggested)|Mac Absolute Time", app.Items(app.Main.cmbTimestampFormat))
             Assert.True(app.Main.cmbTimestampFormat.Enabled)
             app.Choose(0, 0, 2)
             Assert.Equal("None|Unix - seconds (suggested)|Unix - milliseconds|Mac Absolute Time", app.Items(app.Main.cmbTimestampFormat))
+            ' Past Unix seconds lie beyond the present in Mac Absolute Time, which counts from 2001.
+            app.Choose(0, 0, 6)
+            Assert.Equal("Unix - seconds (suggested)", app.Main.cmbTimestampFormat.Items(1))
+            app.Choose(0, 0, 7)
+            Assert.Equal("Mac Absolute Time (suggested)", app.Main.cmbTimestampFormat.Items(3))
             app.Choose(0, 0, 3)
             Assert.Equal("None (suggested)", app.Main.cmbTimestampFormat.Items(0))
             Assert.Empty(app.Said)
@@ -91,7 +96,8 @@ Public Class Form1Tests
     <Fact>
     Public Sub AnalyzeWarnsOfInvalidDatesAndReportsNoGapsMissingChoicesAndOtherTypes()
         Using app As New Ui("CREATE TABLE steady(id INTEGER PRIMARY KEY, d INTEGER); INSERT INTO steady VALUES (1, 0), (2, 5); " &
-                            "CREATE TABLE fractions(id INTEGER PRIMARY KEY, d REAL); INSERT INTO fractions VALUES (1, 1.5), (4, 2.5)")
+                            "CREATE TABLE fractions(id INTEGER PRIMARY KEY, d REAL); INSERT INTO fractions VALUES (1, 1.5), (4, 2.5); " &
+                            "CREATE TABLE notes(id INTEGER PRIMARY KEY, d TEXT); INSERT INTO notes VALUES (1, '2024-01-01 10:00:00'), (3, NULL)")
             app.Choose(0, 0, 1, 0)
             app.Main.btnAnalyze.PerformClick()
             ' Emptying step 5 runs its handler, which enables Analyze again.
@@ -99,11 +105,15 @@ Public Class Form1Tests
             app.Main.btnAnalyze.PerformClick()
             app.Choose(1, 0, 1, 0)
             app.Main.btnAnalyze.PerformClick()
+            ' Date text and a NULL are read as they are, and neither can be shown as Unix seconds.
+            app.Choose(2, 0, 1, 1)
+            app.Main.btnAnalyze.PerformClick()
             Assert.Equal({"Warning: Invalid timestamp values (null, 0, etc.) were found. This might affect the accuracy of the analysis.",
                           "No primary key gaps were found.",
                           "An error occurred. Please make sure all fields are selected correctly.",
-                          "An unexpected error occurred: Unexpected data type for timestamp: System.Double"}, app.Said)
-            Assert.Empty(app.Rows)
+                          "An unexpected error occurred: Unexpected data type for timestamp: System.Double",
+                          "Warning: Invalid timestamp values (null, 0, etc.) were found. This might affect the accuracy of the analysis."}, app.Said)
+            Assert.Equal({"1|3|2024-01-01 10:00:00|"}, app.Rows)
         End Using
     End Sub
 
