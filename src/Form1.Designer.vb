@@ -30,7 +30,7 @@ Partial Class Form1
         Me.btnAnalyze = New System.Windows.Forms.Button()
         Me.cmbTimestampColumn = New System.Windows.Forms.ComboBox()
         Me.cmbTimestampFormat = New System.Windows.Forms.ComboBox()
-        Me.btnTable = New System.Windows.Forms.Label()
+        Me.lblTable = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
@@ -108,14 +108,14 @@ Partial Class Form1
         Me.cmbTimestampFormat.Size = New System.Drawing.Size(324, 24)
         Me.cmbTimestampFormat.TabIndex = 6
         '
-        'btnTable
+        'lblTable
         '
-        Me.btnTable.AutoSize = True
-        Me.btnTable.Location = New System.Drawing.Point(28, 162)
-        Me.btnTable.Name = "btnTable"
-        Me.btnTable.Size = New System.Drawing.Size(97, 16)
-        Me.btnTable.TabIndex = 7
-        Me.btnTable.Text = "2. Select Table"
+        Me.lblTable.AutoSize = True
+        Me.lblTable.Location = New System.Drawing.Point(28, 162)
+        Me.lblTable.Name = "lblTable"
+        Me.lblTable.Size = New System.Drawing.Size(97, 16)
+        Me.lblTable.TabIndex = 7
+        Me.lblTable.Text = "2. Select Table"
         '
         'Label2
         '
@@ -201,7 +201,7 @@ Partial Class Form1
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.btnTable)
+        Me.Controls.Add(Me.lblTable)
         Me.Controls.Add(Me.cmbTimestampFormat)
         Me.Controls.Add(Me.cmbTimestampColumn)
         Me.Controls.Add(Me.btnAnalyze)
@@ -226,7 +226,7 @@ Partial Class Form1
     Friend WithEvents btnAnalyze As Button
     Friend WithEvents cmbTimestampColumn As ComboBox
     Friend WithEvents cmbTimestampFormat As ComboBox
-    Friend WithEvents btnTable As Label
+    Friend WithEvents lblTable As Label
     Friend WithEvents Label2 As Label
     Friend WithEvents Label3 As Label
     Friend WithEvents Label4 As Label

@@ -10,7 +10,7 @@ Public Class Form1Tests
             Assert.NotNull(form.PictureBox2.Image)
             Assert.Equal(16, form.Icon.Width)
             Assert.Equal({"1. Load Database", "2. Select Table", "3. Select PK Column", "4. Select Date Column", "5. Select Time Format"},
-                         {form.btnLoadDb.Text, form.btnTable.Text, form.Label2.Text, form.Label3.Text, form.Label4.Text})
+                         {form.btnLoadDb.Text, form.lblTable.Text, form.Label2.Text, form.Label3.Text, form.Label4.Text})
             Assert.False(form.btnAnalyze.Enabled)
         End Using
     End Sub
